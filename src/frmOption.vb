@@ -1,0 +1,26 @@
+Public Class frmOption
+
+    ''' <summary>
+    ''' Runs on every activation; assigning Value throws if a count lies outside the control's
+    ''' range, 0 to 100 by default.
+    ''' </summary>
+    Private Sub frmOption_Activated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Activated
+        nudRows.Value = RowCount
+        nudColumns.Value = ColumnCount
+    End Sub
+
+    Private Sub btnOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOk.Click
+        RowCount = Convert.ToInt32(nudRows.Value)
+        ColumnCount = Convert.ToInt32(nudColumns.Value)
+        ' The caller saves only on OK.
+        DialogResult = Windows.Forms.DialogResult.OK
+        Close()
+    End Sub
+
+    Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
+        RowCount = Convert.ToInt32(nudRows.Value)
+        ColumnCount = Convert.ToInt32(nudColumns.Value)
+        DialogResult = Windows.Forms.DialogResult.Cancel
+        Close()
+    End Sub
+End Class
