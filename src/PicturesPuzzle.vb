@@ -375,7 +375,7 @@ Partial Class PicturesPuzzle
 
                     ' If the Temp folder under the current directory is missing, the exception
                     ' ends the load in the catch below.
-                    uBmp.Save(My.Computer.FileSystem.CurrentDirectory.ToString & "\Temp\" & iCol.ToString & ".jpg")
+                    uBmp.Save(IO.Path.Combine(My.Computer.FileSystem.CurrentDirectory, "Temp", iCol.ToString & ".jpg"))
                     picBox(iCol).ImageLocation = My.Computer.FileSystem.CurrentDirectory.ToString & "\Temp\" & iCol.ToString & ".jpg"
 
                     Application.DoEvents()
@@ -399,7 +399,7 @@ Partial Class PicturesPuzzle
 
                             iCol = ie + Me.c - 1
 
-                            uBmp.Save(My.Computer.FileSystem.CurrentDirectory.ToString & "\Temp\" & iCol.ToString & ".jpg")
+                            uBmp.Save(IO.Path.Combine(My.Computer.FileSystem.CurrentDirectory, "Temp", iCol.ToString & ".jpg"))
                             picBox(iCol).ImageLocation = My.Computer.FileSystem.CurrentDirectory.ToString & "\Temp\" & iCol.ToString & ".jpg"
 
                             Application.DoEvents()
