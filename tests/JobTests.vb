@@ -5,19 +5,19 @@ Public Class JobTests
     <Fact>
     Public Sub Start_opens_a_puzzle_of_the_setting_size_with_the_last_slot_empty()
         WriteSetting("Rows=3" & vbCrLf & "Columns=4")
-        Dim title As String = Nothing, tiles, empty As Integer, locked, gray, newOn, processOn As Boolean
+        Dim title As String = Nothing, count, empty As Integer, locked, gray, newOn, processOn As Boolean
         RunProgram(Sub()
                        title = Puzzle.Text
-                       tiles = Puzzle.picFrame.Controls.Count
+                       count = Tiles().Count()
                        empty = EmptySlot()
-                       locked = Puzzle.picFrame.Controls.Cast(Of Control)().All(Function(t) Not t.Enabled)
-                       gray = Puzzle.picFrame.Controls.Cast(Of Control)().All(Function(t) t.BackColor = Color.Gray)
+                       locked = Tiles().All(Function(t) Not t.Enabled)
+                       gray = Tiles().All(Function(t) t.BackColor = Color.Gray)
                        newOn = Item(0, 0).Enabled
                        processOn = Item(1).Enabled
                        Main.Close()
                    End Sub)
         Assert.Equal("R=3; C=4", title)
-        Assert.Equal(12, tiles)
+        Assert.Equal(12, count)
         Assert.Equal(12, empty)
         Assert.True(locked And gray)
         Assert.False(newOn Or processOn)
@@ -84,7 +84,7 @@ Public Class JobTests
         Assert.Equal({"", "1", "2", "3", "4", "5", "6", "7", "8"}, shown.OrderBy(Function(t) t).ToArray())
         Assert.Equal("", Tile(EmptySlot()).Text)
         Assert.NotEqual({"1", "2", "3", "4", "5", "6", "7", "8", ""}, shown)
-        Assert.True(Puzzle.picFrame.Controls.Cast(Of Control)().All(Function(t) t.Enabled))
+        Assert.True(Tiles().All(Function(t) t.Enabled))
         Assert.False(Item(0, 0).Enabled Or Item(0, 1).Enabled Or Item(1).Enabled Or Puzzle.btnImageLoad.Enabled)
     End Sub
 
@@ -105,7 +105,7 @@ Public Class JobTests
             Assert.Equal(beside, EmptySlot())
         Next
         Assert.Equal({"You are a winner. Congraguration.....!"}, Messages)
-        Assert.True(Puzzle.picFrame.Controls.Cast(Of Control)().All(Function(t) Not t.Enabled))
+        Assert.True(Tiles().All(Function(t) Not t.Enabled))
         Assert.True(Item(0, 1).Enabled And Item(0, 2).Enabled)
     End Sub
 

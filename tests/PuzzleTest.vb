@@ -102,9 +102,13 @@ Public MustInherit Class PuzzleTest
         GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Tile(slot), {EventArgs.Empty})
     End Sub
 
+    Protected Function Tiles() As IEnumerable(Of Control)
+        Return Puzzle.picFrame.Controls.Cast(Of Control)()
+    End Function
+
     ''' <summary>The slot of the hidden tile, the empty space.</summary>
     Protected Function EmptySlot() As Integer
-        Return Puzzle.picFrame.Controls.Cast(Of Control)().Single(Function(t) Not t.Visible).Name
+        Return Tiles().Single(Function(t) Not t.Visible).Name
     End Function
 
     ''' <summary>
