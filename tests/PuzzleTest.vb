@@ -14,6 +14,7 @@ Public MustInherit Class PuzzleTest
     Protected ReadOnly Messages As New List(Of String)
     Protected Answering As Action(Of Form)
     Private ReadOnly Clock As New Timer With {.Interval = 100}
+    Private seen As Form
     Protected Main As Picture_Slider.mdiMain
 
     Protected Sub New()
@@ -29,6 +30,9 @@ Public MustInherit Class PuzzleTest
         If dialog.GetType().Name = "MessageBoxForm" Then
             Messages.Add(dialog.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(dialog))
             dialog.Close()
+        ElseIf dialog IsNot seen Then
+            ' Answered a tick after it turns active, once its Activated handler has filled it in.
+            seen = dialog
         ElseIf Answering IsNot Nothing Then
             Dim answer As Action(Of Form) = Answering
             Answering = Nothing
