@@ -35,7 +35,8 @@ Partial Class PicturesPuzzle
         Me.ClientSize = New Size(1000, 600)
         Me.picFrame.Size = New Size(mdlValue.ColumnCount * w + 4, mdlValue.RowCount * h + 4)
         Me.picFrame.Location = New Point(0, 0)
-        Me.picImage.Size = New Size(Me.Size.Width - Me.picFrame.Width, Me.Size.Width - Me.picFrame.Width)
+        ' The preview is square, but no taller than leaves room for the load button below it.
+        Me.picImage.Size = New Size(Me.Size.Width - Me.picFrame.Width, Math.Min(Me.Size.Width - Me.picFrame.Width, Me.ClientSize.Height - Me.btnImageLoad.Height))
         Me.picImage.Location = New Point(Me.picFrame.Width + 4, 0)
         Me.btnImageLoad.Location = New Point(Me.picFrame.Width + 4, Me.picImage.Height)
         ' ButtonFrame must run before Lock_Un_Lock, which reads picBox.

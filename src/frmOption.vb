@@ -18,8 +18,6 @@ Public Class frmOption
     End Sub
 
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
-        RowCount = Convert.ToInt32(nudRows.Value)
-        ColumnCount = Convert.ToInt32(nudColumns.Value)
         DialogResult = Windows.Forms.DialogResult.Cancel
         Close()
     End Sub

@@ -5,7 +5,7 @@ Public Class JobTests
     <Fact>
     Public Sub Start_opens_a_puzzle_of_the_setting_size_with_the_last_slot_empty()
         WriteSetting("Rows=3" & vbCrLf & "Columns=4")
-        Dim title As String = Nothing, count, empty As Integer, locked, gray, newOn, processOn As Boolean
+        Dim title As String = Nothing, count, empty As Integer, locked, gray, newOn, processOn, buttonShown As Boolean
         RunProgram(Sub()
                        title = Puzzle.Text
                        count = Tiles().Count()
@@ -14,6 +14,7 @@ Public Class JobTests
                        gray = Tiles().All(Function(t) t.BackColor = Color.Gray)
                        newOn = Item(0, 0).Enabled
                        processOn = Item(1).Enabled
+                       buttonShown = Puzzle.btnImageLoad.Bottom <= Puzzle.ClientSize.Height
                        Main.Close()
                    End Sub)
         Assert.Equal("R=3; C=4", title)
@@ -21,11 +22,12 @@ Public Class JobTests
         Assert.Equal(12, empty)
         Assert.True(locked And gray)
         Assert.False(newOn Or processOn)
+        Assert.True(buttonShown)
         Assert.Empty(Messages)
     End Sub
 
     <Fact>
-    Public Sub Option_ok_rewrites_setting_txt_and_cancel_keeps_the_values_in_memory()
+    Public Sub Option_ok_rewrites_setting_txt_and_cancel_changes_nothing()
         OpenMain(4, 5)
         Dim shown As String = Nothing
         Answering = Sub(f)
@@ -45,7 +47,7 @@ Public Class JobTests
                         options.btnCancel.PerformClick()
                     End Sub
         Item(2, 0).PerformClick()
-        Assert.Equal(2, Picture_Slider.RowCount)
+        Assert.Equal(3, Picture_Slider.RowCount)
         Assert.Equal(6, Picture_Slider.ColumnCount)
         Assert.Equal("Rows=3" & vbCrLf & "Columns=6", IO.File.ReadAllText("setting.txt"))
     End Sub
