@@ -99,8 +99,8 @@ Partial Class PicturesPuzzle
 
     Private Sub MenuFileNewOnClick(ByVal obj As Object, ByVal ea As EventArgs)
 
-        Call Lock_Un_Lock(True)
         Call Mixer()
+        Call Lock_Un_Lock(True)
 
     End Sub
 
@@ -108,8 +108,9 @@ Partial Class PicturesPuzzle
 
         mdiMain.ChMnuEnable(4)
         btnImageLoad.Enabled = False
-        Call Lock_Un_Lock(True)
+        ' The tiles unlock after the shuffle, so a click cannot move them or win while it runs.
         Call Mixer()
+        Call Lock_Un_Lock(True)
 
     End Sub
 
@@ -416,14 +417,18 @@ Partial Class PicturesPuzzle
 
                 Next 'For x....
 
+                uBmp.Dispose()
+                ' The preview of an earlier load is released as the new one replaces it.
+                If picImage.Image IsNot Nothing Then picImage.Image.Dispose()
                 picImage.Image = bmp
                 Me.Cursor = Cursors.Default
                 mdiMain.ChMnuEnable(2)
 
             Catch ex As Exception
 
-                ' Any failure, including an unreadable file, stops the load silently.
+                ' Any failure, including an unreadable file, stops the load with a message.
                 Me.Cursor = Cursors.Default
+                MsgBox("The picture could not be loaded.")
                 Exit Sub
 
             End Try

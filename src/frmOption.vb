@@ -1,10 +1,10 @@
 Public Class frmOption
 
     ''' <summary>
-    ''' Runs on every activation; assigning Value throws if a count lies outside the control's
-    ''' range, 0 to 100 by default.
+    ''' Runs once as the dialog loads, so edits survive a switch to another window; assigning
+    ''' Value throws if a count lies outside the control's range, 0 to 100 by default.
     ''' </summary>
-    Private Sub frmOption_Activated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Activated
+    Private Sub frmOption_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         nudRows.Value = RowCount
         nudColumns.Value = ColumnCount
     End Sub

@@ -54,6 +54,7 @@ Public Class mdiMain
         If DialogResult.OK = frmOption.ShowDialog(Me) Then
             SaveSetting()
         End If
+        frmOption.Dispose()
     End Sub
     Private Sub MenuFileStartOnClick(ByVal obj As Object, ByVal ea As EventArgs)
         ' Disables the whole Process menu so Start cannot run again until ChMnuEnable(2)
@@ -127,7 +128,7 @@ Public Class mdiMain
     End Sub
     Private Sub OpenSetting()
         Try
-            Dim sread As IO.StreamReader = New IO.StreamReader(My.Computer.FileSystem.CurrentDirectory + "\setting.txt")
+            Using sread As IO.StreamReader = New IO.StreamReader(My.Computer.FileSystem.CurrentDirectory + "\setting.txt")
             Dim first As Boolean = True
             Dim valmain As String = sread.ReadLine()
             Dim val As Int32
@@ -148,7 +149,7 @@ Public Class mdiMain
                 '//----------------------------------------------------------------
                 valmain = sread.ReadLine()
             End While
-            sread.Close()
+            End Using
         Catch ex As Exception
             ' Reached for any failure, including a value that is not a number, not just a missing
             ' file; counts read before it are kept.

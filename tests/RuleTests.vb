@@ -39,12 +39,12 @@ Public Class RuleTests
     End Sub
 
     <Fact>
-    Public Sub A_file_that_is_no_picture_stops_the_load_silently()
+    Public Sub A_file_that_is_no_picture_stops_the_load_with_a_message()
         OpenMain(2, 2)
         IO.File.WriteAllText(SamplePicture("text.jpg"), "no picture")
         ChooseFile(SamplePicture("text.jpg"))
         Item(0, 1).PerformClick()
-        Assert.Empty(Messages)
+        Assert.Equal({"The picture could not be loaded."}, Messages)
         Assert.Empty(TempFiles())
         Assert.Null(Tile(1).Image)
         Assert.False(Item(1).Enabled)
