@@ -31,7 +31,7 @@ Public MustInherit Class PuzzleTest
             Messages.Add(dialog.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(dialog))
             dialog.Close()
         ElseIf dialog IsNot seen Then
-            ' Answered a tick after it turns active, once its Activated handler has filled it in.
+            ' Answered a tick after it turns active, once it has filled itself in and shown.
             seen = dialog
         ElseIf Answering IsNot Nothing Then
             Dim answer As Action(Of Form) = Answering
