@@ -4,8 +4,9 @@ Imports System.Reflection
 
 ''' <summary>
 ''' Runs the program's own forms in a folder of the test's own, as the program does from the folder
-''' it starts in, and answers its modal dialogs: message boxes are read and closed, any other
-''' dialog is handed to Answering once it is active.
+''' it starts in, and answers its modal dialogs, found among the open forms whichever has the focus:
+''' message boxes are read and closed, any other dialog is handed to Answering once it shows. One
+''' that nothing answers is closed after 30 seconds, so that the test fails and does not hang.
 ''' </summary>
 Public MustInherit Class PuzzleTest
     Implements IDisposable
@@ -15,6 +16,7 @@ Public MustInherit Class PuzzleTest
     Protected Answering As Action(Of Form)
     Private ReadOnly Clock As New Timer With {.Interval = 100}
     Private seen As Form
+    Private seenAt As Date
     Protected Main As Picture_Slider.mdiMain
 
     Protected Sub New()
@@ -25,18 +27,21 @@ Public MustInherit Class PuzzleTest
     End Sub
 
     Private Sub AnswerDialogs(ByVal sender As Object, ByVal e As EventArgs)
-        Dim dialog As Form = Form.ActiveForm
-        If dialog Is Nothing OrElse Not dialog.Modal Then Return
+        Dim dialog As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.Modal AndAlso f.Visible)
+        If dialog Is Nothing Then Return
         If dialog.GetType().Name = "MessageBoxForm" Then
             Messages.Add(dialog.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(dialog))
             dialog.Close()
         ElseIf dialog IsNot seen Then
-            ' Answered a tick after it turns active, once it has filled itself in and shown.
+            ' Answered a tick after it shows, once it has filled itself in.
             seen = dialog
+            seenAt = Date.Now
         ElseIf Answering IsNot Nothing Then
             Dim answer As Action(Of Form) = Answering
             Answering = Nothing
             answer(dialog)
+        ElseIf Date.Now > seenAt.AddSeconds(30) Then
+            dialog.Close()
         End If
     End Sub
 
