@@ -378,7 +378,7 @@ Partial Class PicturesPuzzle
                     ' If the Temp folder under the current directory is missing, the exception
                     ' ends the load in the catch below.
                     uBmp.Save(IO.Path.Combine(My.Computer.FileSystem.CurrentDirectory, "Temp", iCol.ToString & ".jpg"))
-                    picBox(iCol).ImageLocation = My.Computer.FileSystem.CurrentDirectory.ToString & "\Temp\" & iCol.ToString & ".jpg"
+                    picBox(iCol).ImageLocation = My.Computer.FileSystem.CurrentDirectory & "\Temp\" & iCol.ToString & ".jpg"
 
                     Application.DoEvents()
 
@@ -402,7 +402,7 @@ Partial Class PicturesPuzzle
                             iCol = ie + Me.c - 1
 
                             uBmp.Save(IO.Path.Combine(My.Computer.FileSystem.CurrentDirectory, "Temp", iCol.ToString & ".jpg"))
-                            picBox(iCol).ImageLocation = My.Computer.FileSystem.CurrentDirectory.ToString & "\Temp\" & iCol.ToString & ".jpg"
+                            picBox(iCol).ImageLocation = My.Computer.FileSystem.CurrentDirectory & "\Temp\" & iCol.ToString & ".jpg"
 
                             Application.DoEvents()
                             ie += Me.c
@@ -462,7 +462,7 @@ Partial Class PicturesPuzzle
             Me.Cursor = Cursors.WaitCursor
             mdiMain.ChMnuEnable(3)
 
-            For Each f As String In My.Computer.FileSystem.GetFiles(My.Computer.FileSystem.CurrentDirectory.ToString & "\Temp\")
+            For Each f As String In My.Computer.FileSystem.GetFiles(My.Computer.FileSystem.CurrentDirectory & "\Temp\")
                 My.Computer.FileSystem.DeleteFile(f)
                 Application.DoEvents()
             Next
