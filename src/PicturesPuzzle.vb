@@ -204,10 +204,10 @@ Partial Class PicturesPuzzle
         Dim l As Integer
         Dim t1 As Integer = (r - 1) * 2
         Dim z As Integer
-        Dim iMinus As Integer = vindex - c
-        Dim iMax As Integer = vindex + c
-        Dim ie As Integer = vindex + 1
-        Dim [is] As Integer = vindex - 1
+        Dim iUp As Integer = vindex - c
+        Dim iDown As Integer = vindex + c
+        Dim iRight As Integer = vindex + 1
+        Dim iLeft As Integer = vindex - 1
 
         Dim k1 As Integer = 1
 
@@ -244,14 +244,14 @@ Partial Class PicturesPuzzle
 
                         If vindex Mod 2 = 0 Then
 
-                            If ie = p(v - 1) + 1 Then
-                                ie = -1
+                            If iRight = p(v - 1) + 1 Then
+                                iRight = -1
                             End If
 
                         ElseIf Not vindex Mod 2 = 0 Then
 
-                            If [is] = p(v - 1) - 1 Then
-                                [is] = -1
+                            If iLeft = p(v - 1) - 1 Then
+                                iLeft = -1
                             End If
 
                         End If
@@ -261,11 +261,11 @@ Partial Class PicturesPuzzle
 
                         If Not (vindex Mod c = 0) Then
 
-                            If [is] = p(v - 1) - 1 Then [is] = -1
+                            If iLeft = p(v - 1) - 1 Then iLeft = -1
 
                         ElseIf vindex Mod c = 0 Then
 
-                            If ie = p(v - 1) + 1 Then ie = -1
+                            If iRight = p(v - 1) + 1 Then iRight = -1
 
                         End If '// If vi...
 
@@ -281,19 +281,19 @@ Partial Class PicturesPuzzle
 
             If Ln = 0 Then
 
-                z = ie
+                z = iRight
 
             ElseIf Ln = 1 Then
 
-                z = [is]
+                z = iLeft
 
             ElseIf Ln = 2 Then
 
-                z = iMinus
+                z = iUp
 
             ElseIf Ln = 3 Then
 
-                z = iMax
+                z = iDown
 
             End If
 
