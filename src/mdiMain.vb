@@ -12,36 +12,36 @@ Public Class mdiMain
 
     Public Sub New()
         Dim seq As Integer
-        Dim mnifExit, mninFile, mninOption, mnivStart, mninTool As MenuItem
+        Dim miExit, miFile, miOption, miStart, miTool As MenuItem
         InitializeComponent()
         Menu = New MainMenu()
 
 
         miNew = New MenuItem("&New", AddressOf MenuFileNewOnClick, Shortcut.CtrlN)
         miLoadPic = New MenuItem("&Load Picture", AddressOf MenuFileLoadPicOnClick, Shortcut.CtrlL)
-        mnivStart = New MenuItem("&Start", AddressOf MenuFileStartOnClick, Shortcut.CtrlS)
+        miStart = New MenuItem("&Start", AddressOf MenuFileStartOnClick, Shortcut.CtrlS)
         miClose = New MenuItem("Close", AddressOf MenuFileCloseOnClick, Shortcut.CtrlC)
-        mnifExit = New MenuItem("E&xit", AddressOf MenuFileExitOnClick, Shortcut.CtrlX)
+        miExit = New MenuItem("E&xit", AddressOf MenuFileExitOnClick, Shortcut.CtrlX)
 
-        mninOption = New MenuItem("&Option", AddressOf MenuOptionOnClick, Shortcut.CtrlT)
-        mninFile = New MenuItem("&File")
+        miOption = New MenuItem("&Option", AddressOf MenuOptionOnClick, Shortcut.CtrlT)
+        miFile = New MenuItem("&File")
         miProcess = New MenuItem("&Process")
-        mninTool = New MenuItem("&Tool")
+        miTool = New MenuItem("&Tool")
 
         '//Compose menu File
-        seq = Menu.MenuItems.Add(mninFile)
+        seq = Menu.MenuItems.Add(miFile)
         Menu.MenuItems(seq).MenuItems.Add(miNew)
         Menu.MenuItems(seq).MenuItems.Add(miLoadPic)
         Menu.MenuItems(seq).MenuItems.Add(miClose)
-        Menu.MenuItems(seq).MenuItems.Add(mnifExit)
+        Menu.MenuItems(seq).MenuItems.Add(miExit)
 
         '//Compose menu Process
         seq = Menu.MenuItems.Add(miProcess)
-        Menu.MenuItems(seq).MenuItems.Add(mnivStart)
+        Menu.MenuItems(seq).MenuItems.Add(miStart)
 
         '//Compose menu Tool
-        seq = Menu.MenuItems.Add(mninTool)
-        Menu.MenuItems(seq).MenuItems.Add(mninOption)
+        seq = Menu.MenuItems.Add(miTool)
+        Menu.MenuItems(seq).MenuItems.Add(miOption)
 
     End Sub
 
