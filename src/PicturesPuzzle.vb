@@ -182,13 +182,13 @@ Partial Class PicturesPuzzle
         End Try
     End Function
 
-    Private Sub Lock_Un_Lock(ByVal Tpe As Boolean)
+    Private Sub Lock_Un_Lock(ByVal unlock As Boolean)
 
 
         ' Stops at c*r-1 because the spare element of picBox is Nothing.
         For i As Integer = 0 To c * r - 1
 
-            picBox(i).Enabled = Tpe
+            picBox(i).Enabled = unlock
 
         Next
 
