@@ -131,20 +131,20 @@ Public Class mdiMain
             Using sread As IO.StreamReader = New IO.StreamReader(My.Computer.FileSystem.CurrentDirectory + "\setting.txt")
             Dim first As Boolean = True
             Dim valmain As String = sread.ReadLine()
-            Dim val As Int32
+            Dim iEqual As Int32
             ' ReadLine gives Nothing at end of file, which VB compares equal to an empty string,
             ' so reading stops there or at a blank line.
             While valmain <> ""
-                val = valmain.IndexOf("=")
+                iEqual = valmain.IndexOf("=")
                 '//----------------------------------------------------------------
                 If first Then
                     ' The first line always goes to RowCount whatever its key; the text is
                     ' converted implicitly, e.g. "Rows=4" gives "4" and then 4.
-                    RowCount = valmain.Substring(val + 1).Trim()
+                    RowCount = valmain.Substring(iEqual + 1).Trim()
                     first = False
                 Else
                     ' Every later line overwrites ColumnCount, so the last line wins.
-                    ColumnCount = valmain.Substring(val + 1).Trim()
+                    ColumnCount = valmain.Substring(iEqual + 1).Trim()
                 End If
                 '//----------------------------------------------------------------
                 valmain = sread.ReadLine()
